@@ -49,4 +49,20 @@ Module DupCehck
     Public ErrorCnt As Integer
     Public WriteCnt As Integer
 
+    ''' <summary>
+    ''' Mono's combo cell neither shows nor commits the ValueMember of a DataSource, so the combo
+    ''' columns of frmDupSet and frmSortSet list the Display texts of their code tables and each cell
+    ''' holds a text. A code is its text's place in the list, counted from 1 as the tables number them.
+    ''' </summary>
+    Public Function ComboText(ByVal column As DataGridViewColumn, ByVal code As Integer) As Object
+        Return CType(column, DataGridViewComboBoxColumn).Items(code - 1)
+    End Function
+
+    ''' <summary>
+    ''' The code of a combo cell's text; 0 for an empty cell.
+    ''' </summary>
+    Public Function ComboCode(ByVal cell As DataGridViewCell) As Integer
+        Return CType(cell.OwningColumn, DataGridViewComboBoxColumn).Items.IndexOf(cell.Value) + 1
+    End Function
+
 End Module

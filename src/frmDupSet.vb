@@ -13,6 +13,9 @@ Public Class frmDupSet
         Dim cnt As Integer
 
         Me.Text = "★かんたん重複ソート★ - 削除条件設定"
+        ' Mono's combo cell makes the form's BindingContext at its first edit, and the grid then rebinds,
+        ' ending that edit with the cell emptied; made here, before any edit.
+        Me.BindingContext = New BindingContext()
 
         '既存のコンボボックス列を一旦取り消す
         With Me.dgvField
@@ -50,30 +53,30 @@ Public Class frmDupSet
             ' replaces Column3. This keeps column 1 as the data type and column 2 as the
             ' aggregation method, the indexes that every Item(1, n) and Item(2, n) call relies on.
             sel1.DataPropertyName = "FieldType"                     'データテーブル(既存)との項目名の関連付け
-            sel1.DataSource = dt1                                   'コンボボックス用データの設定
-            sel1.ValueMember = "Value"                              'DataSource内で実データの値と対応する要素
-            sel1.DisplayMember = "Display"                          'DataSource内で表示用データとして使用する要素
+            For Each row As DataRow In dt1.Rows                     'コンボボックス用データの設定(表示用データ)
+                sel1.Items.Add(row("Display"))
+            Next
             sel1.HeaderText = "データ型"
 
             'コンボボックスを追加する
             Me.dgvField.Columns.Insert(Me.dgvField.Columns(1).Index, sel1)
 
             'コンボボックス列(Column2)を削除する
-            Me.dgvField.Columns.Remove("column2")
+            Me.dgvField.Columns.Remove("Column2")
 
             'コンボボックスの設定(集計方法)
             sel2 = New DataGridViewComboBoxColumn
             sel2.DataPropertyName = "SelField"                      'データテーブル(既存)との項目名の関連付け
-            sel2.DataSource = dt2                                   'コンボボックス用データの設定
-            sel2.ValueMember = "Value"                              'DataSource内で実データの値と対応する要素
-            sel2.DisplayMember = "Display"                          'DataSource内で表示用データとして使用する要素
+            For Each row As DataRow In dt2.Rows                     'コンボボックス用データの設定(表示用データ)
+                sel2.Items.Add(row("Display"))
+            Next
             sel2.HeaderText = "集計方法"
 
             'コンボボックスを追加する
             Me.dgvField.Columns.Insert(Me.dgvField.Columns(2).Index, sel2)
 
             'コンボボックス列(Column3)を削除する
-            Me.dgvField.Columns.Remove("column3")
+            Me.dgvField.Columns.Remove("Column3")
 
             '現在の行をすべて削除
             Me.dgvField.Rows.Clear()
@@ -85,10 +88,10 @@ Public Class frmDupSet
                 Me.dgvField.Rows.Add(New Object() {FieldName(cnt)})
 
                 '既存の設定を表示
-                Me.dgvField.Item(1, cnt).Value = FieldType(cnt)     'データ型
+                Me.dgvField.Item(1, cnt).Value = ComboText(sel1, FieldType(cnt))     'データ型
                 ' The loop runs 0 To FieldCnt, so FieldCnt is used as the last index and FieldCnt
                 ' + 1 rows are added.
-                Me.dgvField.Item(2, cnt).Value = FieldWhere(cnt)    '集計方法
+                Me.dgvField.Item(2, cnt).Value = ComboText(sel2, FieldWhere(cnt))    '集計方法
 
             Next cnt
         End With
@@ -115,8 +118,8 @@ Public Class frmDupSet
             '再度セットする
             Me.dgvField.Rows.Add(New Object() {FieldName(cnt)})
 
-            Me.dgvField.Item(1, cnt).Value = FieldType(cnt)     'データ型
-            Me.dgvField.Item(2, cnt).Value = FieldWhere(cnt)    '集計方法
+            Me.dgvField.Item(1, cnt).Value = ComboText(Me.dgvField.Columns(1), FieldType(cnt))     'データ型
+            Me.dgvField.Item(2, cnt).Value = ComboText(Me.dgvField.Columns(2), FieldWhere(cnt))    '集計方法
         Next cnt
     End Sub
 
@@ -132,7 +135,7 @@ Public Class frmDupSet
         For cnt = 0 To Me.dgvField.Rows.Count - 1
 
             '選択されていなかったらエラー
-            If Me.dgvField.Item(2, cnt).Value = 0 Then
+            If ComboCode(Me.dgvField.Item(2, cnt)) = 0 Then
                 ' An empty combo cell compares equal to 0, so a row with no choice stops here.
                 MessageBox.Show("集計方法を選択してください。", "★かんたん重複ソート★")
                 Me.dgvField.CurrentCell = Me.dgvField.Item(2, cnt)
@@ -140,17 +143,17 @@ Public Class frmDupSet
             End If
 
             ' Codes 4, 5 and 8 pass for any data type.
-            Select Case Me.dgvField.Item(2, cnt).Value
+            Select Case ComboCode(Me.dgvField.Item(2, cnt))
                 Case 1
                     key_js = key_js + 1
                 Case 2, 3                               'MAX or MIN
-                    If Me.dgvField.Item(1, cnt).Value = 4 Then
+                    If ComboCode(Me.dgvField.Item(1, cnt)) = 4 Then
                         MessageBox.Show("データ型が「メモ」の場合は、集計方法に集計関数を指定できません。", "★かんたん重複ソート★")
                         Me.dgvField.CurrentCell = Me.dgvField.Item(2, cnt)
                         Return
                     End If
                 Case 6, 7                               'SUM or AVG
-                    If Me.dgvField.Item(1, cnt).Value <> 2 Then
+                    If ComboCode(Me.dgvField.Item(1, cnt)) <> 2 Then
                         MessageBox.Show("データ型が「数値」以外の場合は、集計方法に「合計/平均」を指定できません。", "★かんたん重複ソート★")
                         Me.dgvField.CurrentCell = Me.dgvField.Item(2, cnt)
                         Return
@@ -158,10 +161,10 @@ Public Class frmDupSet
             End Select
 
             '各項目の条件設定をPublic変数へ保存
-            FieldType(cnt) = Me.dgvField.Item(1, cnt).Value     'データ型
+            FieldType(cnt) = ComboCode(Me.dgvField.Item(1, cnt))     'データ型
             ' Each row is saved as soon as it passes, so rows before a failing row are already
             ' stored when validation returns.
-            FieldWhere(cnt) = Me.dgvField.Item(2, cnt).Value    '集計方法
+            FieldWhere(cnt) = ComboCode(Me.dgvField.Item(2, cnt))    '集計方法
         Next cnt
 
         'キーがなければエラー

@@ -9,6 +9,9 @@ Public Class frmSortSet
 
     Private Sub frmSortSet_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = "★かんたん重複ソート★ - 並び替え条件設定"
+        ' Mono's combo cell makes the form's BindingContext at its first edit, and the grid then rebinds,
+        ' ending that edit with the cell emptied; made here, before any edit.
+        Me.BindingContext = New BindingContext()
 
         Dim wField As New DataTable("FieldList")
         wField.Columns.Add("Display", GetType(String))
@@ -26,24 +29,24 @@ Public Class frmSortSet
 
         Dim wField2 As New DataGridViewComboBoxColumn
         wField2.DataPropertyName = "FieldType"
-        wField2.DataSource = wField
-        wField2.ValueMember = "Value"
-        wField2.DisplayMember = "Display"
+        For Each row As DataRow In wField.Rows
+            wField2.Items.Add(row("Display"))
+        Next
         wField2.HeaderText = "データ型"
         ' The data-bound combo column is inserted at the designer column's index before that
         ' column is removed, so index 1 stays the data type, index 2 the sort order and index 3
         ' the hidden field number.
         dgvField.Columns.Insert(dgvField.Columns(1).Index, wField2)
-        dgvField.Columns.Remove("column2")
+        dgvField.Columns.Remove("Column2")
 
         Dim wSort2 As New DataGridViewComboBoxColumn
         wSort2.DataPropertyName = "SelField"
-        wSort2.DataSource = wSort
-        wSort2.ValueMember = "Value"
-        wSort2.DisplayMember = "Display"
+        For Each row As DataRow In wSort.Rows
+            wSort2.Items.Add(row("Display"))
+        Next
         wSort2.HeaderText = "並び替え順"
         dgvField.Columns.Insert(dgvField.Columns(2).Index, wSort2)
-        dgvField.Columns.Remove("column3")
+        dgvField.Columns.Remove("Column3")
 
         ReDim wFieldName(FieldCnt)
         ReDim wFieldView(FieldCnt)
@@ -59,7 +62,7 @@ Public Class frmSortSet
             For i = 0 To SortField.Length - 1
                 ' Saved keys whose field index exceeds the current field count are skipped.
                 If SortField(i) <= FieldCnt Then
-                    dgvField.Rows.Add(wFieldName(SortField(i)), SortType(i), SortWhere(i), SortField(i))
+                    dgvField.Rows.Add(wFieldName(SortField(i)), ComboText(wField2, SortType(i)), ComboText(wSort2, SortWhere(i)), SortField(i))
                     wFieldView(SortField(i)) = False
                 End If
             Next
@@ -83,7 +86,7 @@ Public Class frmSortSet
             If wFieldName(i) = lbFields.SelectedItem Then
                 wFieldView(i) = False
                 ' New keys start with value 1 in both combos, the first entry of each list.
-                dgvField.Rows.Add(lbFields.SelectedItem, 1, 1, i)
+                dgvField.Rows.Add(lbFields.SelectedItem, ComboText(dgvField.Columns(1), 1), ComboText(dgvField.Columns(2), 1), i)
             End If
         Next
 
@@ -99,7 +102,7 @@ Public Class frmSortSet
     Private Sub btnAllAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAllAdd.Click
         For i = 0 To FieldCnt
             If wFieldView(i) = True Then
-                dgvField.Rows.Add(wFieldName(i), 1, 1, i)
+                dgvField.Rows.Add(wFieldName(i), ComboText(dgvField.Columns(1), 1), ComboText(dgvField.Columns(2), 1), i)
                 wFieldView(i) = False
             End If
         Next
@@ -156,11 +159,11 @@ Public Class frmSortSet
         ReDim SortWhere(dgcnt)
         For i = 0 To dgcnt
             SortField(i) = dgvField.Item(3, i).Value
-            SortType(i) = dgvField.Item(1, i).Value
-            SortWhere(i) = dgvField.Item(2, i).Value
+            SortType(i) = ComboCode(dgvField.Item(1, i))
+            SortWhere(i) = ComboCode(dgvField.Item(2, i))
             ' Besides the key arrays, the chosen data type is also written into FieldType for that
             ' field.
-            FieldType(dgvField.Item(3, i).Value) = dgvField.Item(1, i).Value
+            FieldType(dgvField.Item(3, i).Value) = ComboCode(dgvField.Item(1, i))
         Next
 
         ' Set before Close so the caller sees OK; btnCancel returns Cancel.
