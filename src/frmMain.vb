@@ -211,20 +211,20 @@ Public Class frmMain
     End Sub
 
     Private Sub tsbCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbCheck.Click
-        ' Start is Process.Start through the file-level import, so the output opens in its
-        ' associated program.
-        Start(OutFileName)
+        ' Start is Process.Start through the file-level import. Mono opens no document or address
+        ' itself, so the output is handed to the desktop's opener, xdg-open, in its associated program.
+        Start("xdg-open", """" & OutFileName & """")
     End Sub
 
     Private Sub tsbHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbHelp.Click
 
         ' The manual opens in the default browser, not in the side panel.
-        Start("http://www.vendor.example/seihin/DupCheck/DupCheck-Manual.html")
+        Start("xdg-open", "http://www.vendor.example/seihin/DupCheck/DupCheck-Manual.html")
 
     End Sub
 
     Private Sub tsbHomePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbHomePage.Click
-        Start("http://www.vendor.example/")
+        Start("xdg-open", "http://www.vendor.example/")
     End Sub
 
     Private Sub dgvData_RowPostPaint(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowPostPaintEventArgs) Handles dgvData.RowPostPaint
