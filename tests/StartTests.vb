@@ -77,7 +77,8 @@ Public Class StartTests
             If File.Exists(opened) AndAlso File.ReadAllLines(opened).Length = 3 Then Exit For
             Threading.Thread.Sleep(50)
         Next
-        Assert.Equal({main.lblOutFile.Text, "http://www.vendor.example/seihin/DupCheck/DupCheck-Manual.html", "http://www.vendor.example/"}, File.ReadAllLines(opened))
+        ' The three openers run side by side, so their lines come in any order.
+        Assert.Equal({main.lblOutFile.Text, "http://www.vendor.example/", "http://www.vendor.example/seihin/DupCheck/DupCheck-Manual.html"}, File.ReadAllLines(opened).OrderBy(Function(l) l, StringComparer.Ordinal))
         Ui.Quit(main)
     End Sub
 

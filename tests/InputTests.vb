@@ -1,0 +1,33 @@
+''' <summary>
+''' Jobs 3 and 4: choosing the input in frmInData.
+''' </summary>
+Public Class InputTests
+
+    <Fact>
+    Public Sub ChoosingATextInput()
+        Dim input As String = Ui.Input("chosen.txt", "x" & vbTab & "y,z", "1" & vbTab & "2,3", "4" & vbTab & "5,6")
+        Dim main As frmMain = Ui.Start()
+        Ui.Answer(Sub(f)
+                      Dim d As frmInData = CType(f, frmInData)
+                      d.txtFileName.Text = input & ".missing"
+                      d.btnOK.PerformClick()
+                      d.txtFileName.Text = Ui.Input("one.csv", "a,b")
+                      d.btnOK.PerformClick()
+                      d.txtFileName.Text = input
+                      d.chkFirst.Checked = False
+                      d.chkAuto.Checked = False
+                      d.optComma.Checked = True
+                      d.btnOK.PerformClick()
+                  End Sub, Press("OK"), Press("OK"))
+        main.tsbInFile.PerformClick()
+        Assert.Equal({"★かんたん重複ソート★ - 入力ファイルの選択", "ファイルが見つかりません。確認してください。",
+                      "データがありません。ファイルを確認してください。"}, Ui.Seen)
+        Assert.Equal(input, main.lblInFile.Text)
+        Assert.Equal(input.Replace("chosen.txt", "chosen_" & Now.ToString("yyyyMMdd") & ".csv"), main.lblOutFile.Text)
+        Assert.Equal("F002 (z)", main.dgvData.Columns(1).HeaderText)
+        Assert.Equal({"x" & vbTab & "y", "1" & vbTab & "2", "4" & vbTab & "5"}, main.dgvData.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
+        Assert.Equal("表示は、入力データの先頭100件のみです。", main.tslStatus.Text)
+        Ui.Quit(main)
+    End Sub
+
+End Class
