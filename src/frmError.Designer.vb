@@ -30,13 +30,13 @@ Partial Class frmError
         '
         Me.lblErrorMsg.Location = New System.Drawing.Point(12, 9)
         Me.lblErrorMsg.Name = "lblErrorMsg"
-        Me.lblErrorMsg.Size = New System.Drawing.Size(490, 36)
+        Me.lblErrorMsg.Size = New System.Drawing.Size(490, 48)
         Me.lblErrorMsg.TabIndex = 0
         '
         'Label1
         '
         Me.Label1.AutoSize = True
-        Me.Label1.Location = New System.Drawing.Point(12, 50)
+        Me.Label1.Location = New System.Drawing.Point(12, 62)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(53, 12)
         Me.Label1.TabIndex = 1
@@ -44,7 +44,7 @@ Partial Class frmError
         '
         'txtData
         '
-        Me.txtData.Location = New System.Drawing.Point(12, 66)
+        Me.txtData.Location = New System.Drawing.Point(12, 78)
         Me.txtData.Multiline = True
         Me.txtData.Name = "txtData"
         Me.txtData.ReadOnly = True
@@ -55,7 +55,7 @@ Partial Class frmError
         'Label2
         '
         Me.Label2.AutoSize = True
-        Me.Label2.Location = New System.Drawing.Point(12, 114)
+        Me.Label2.Location = New System.Drawing.Point(12, 126)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(23, 12)
         Me.Label2.TabIndex = 3
@@ -63,7 +63,7 @@ Partial Class frmError
         '
         'txtSQL
         '
-        Me.txtSQL.Location = New System.Drawing.Point(12, 130)
+        Me.txtSQL.Location = New System.Drawing.Point(12, 142)
         Me.txtSQL.Multiline = True
         Me.txtSQL.Name = "txtSQL"
         Me.txtSQL.ReadOnly = True
@@ -74,7 +74,7 @@ Partial Class frmError
         'btnContinue
         '
         Me.btnContinue.DialogResult = System.Windows.Forms.DialogResult.OK
-        Me.btnContinue.Location = New System.Drawing.Point(62, 203)
+        Me.btnContinue.Location = New System.Drawing.Point(62, 215)
         Me.btnContinue.Name = "btnContinue"
         Me.btnContinue.Size = New System.Drawing.Size(120, 23)
         Me.btnContinue.TabIndex = 5
@@ -83,7 +83,7 @@ Partial Class frmError
         '
         'btnSkip
         '
-        Me.btnSkip.Location = New System.Drawing.Point(197, 203)
+        Me.btnSkip.Location = New System.Drawing.Point(197, 215)
         Me.btnSkip.Name = "btnSkip"
         Me.btnSkip.Size = New System.Drawing.Size(120, 23)
         Me.btnSkip.TabIndex = 6
@@ -93,7 +93,7 @@ Partial Class frmError
         'btnCancel
         '
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnCancel.Location = New System.Drawing.Point(332, 203)
+        Me.btnCancel.Location = New System.Drawing.Point(332, 215)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(120, 23)
         Me.btnCancel.TabIndex = 7
@@ -106,7 +106,7 @@ Partial Class frmError
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(514, 238)
+        Me.ClientSize = New System.Drawing.Size(514, 250)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnSkip)
         Me.Controls.Add(Me.btnContinue)
