@@ -52,10 +52,13 @@ Module DupCehck
     ''' <summary>
     ''' Mono's combo cell neither shows nor commits the ValueMember of a DataSource, so the combo
     ''' columns of frmDupSet and frmSortSet list the Display texts of their code tables and each cell
-    ''' holds a text. A code is its text's place in the list, counted from 1 as the tables number them.
+    ''' holds a text. A code is its text's place in the list, counted from 1 as the tables number them;
+    ''' a code that the list lacks (0 for a field with no setting yet) leaves the cell empty.
     ''' </summary>
     Public Function ComboText(ByVal column As DataGridViewColumn, ByVal code As Integer) As Object
-        Return CType(column, DataGridViewComboBoxColumn).Items(code - 1)
+        Dim items As DataGridViewComboBoxCell.ObjectCollection = CType(column, DataGridViewComboBoxColumn).Items
+        If code < 1 OrElse code > items.Count Then Return Nothing
+        Return items(code - 1)
     End Function
 
     ''' <summary>

@@ -87,9 +87,10 @@ Public Class SettingTests
     Public Sub ScreensRefuseChoicesThatCannotRun()
         Dim main As frmMain = Ui.Start(Ui.Input("checks.csv", "a,b", "1,2"))
         Dim ok As Action(Of Form) = Press("OK")
+        ' A field with no aggregation yet, as an .xls input leaves a new field, shows an empty cell.
+        FieldWhere(1) = 0
         Ui.Answer(Sub(f)
                       Dim d As frmDupSet = CType(f, frmDupSet)
-                      d.dgvField.Item(2, 1).Value = Nothing
                       d.btnNext.PerformClick()
                       Choose(d.dgvField, 1, 1, 4)
                       Choose(d.dgvField, 2, 1, 2)
