@@ -4,7 +4,10 @@
 ' would refuse it or read it otherwise: DELETE * FROM, the aggregates First and Last (by input
 ' order), and the column types of CREATE TABLE, enforced as Jet enforces them. A Date field keeps
 ' the text that it was given, and sorts and groups by the date that the text reads as.
+' A data source whose Extended Properties name Excel 8.0 is an .xls workbook, read whole with
+' ExcelDataReader: its sheets are its tables, named with a trailing $, read as HDR=NO reads them.
 Imports System.Text.RegularExpressions
+Imports ExcelDataReader
 Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
@@ -16,6 +19,7 @@ Namespace Global.System.Data.OleDb
     Public Class OleDbConnection
         Public Property ConnectionString As String
         Friend Sqlite As SqliteConnection
+        Friend Workbook As DataSet
 
         Shared Sub New()
             SqliteFunction.RegisterFunction(GetType(JetFirst))
@@ -25,12 +29,19 @@ Namespace Global.System.Data.OleDb
         End Sub
 
         Public Sub Open()
-            Sqlite = OpenSqlite(ConnectionString)
+            Dim builder As New Common.DbConnectionStringBuilder()
+            builder.ConnectionString = ConnectionString
+            If builder.ContainsKey("Extended Properties") AndAlso CStr(builder("Extended Properties")).Contains("Excel 8.0") Then
+                Workbook = ReadWorkbook(DataSource(ConnectionString))
+            Else
+                Sqlite = OpenSqlite(ConnectionString)
+            End If
         End Sub
 
         Public Sub Close()
             If Sqlite IsNot Nothing Then Sqlite.Close()
             Sqlite = Nothing
+            Workbook = Nothing
         End Sub
 
         ''' <summary>
@@ -41,11 +52,41 @@ Namespace Global.System.Data.OleDb
             For Each name As String In {"TABLE_CATALOG", "TABLE_SCHEMA", "TABLE_NAME", "TABLE_TYPE"}
                 table.Columns.Add(name)
             Next
+            If Workbook IsNot Nothing Then
+                For Each sheet As DataTable In Workbook.Tables
+                    table.Rows.Add(Nothing, Nothing, sheet.TableName, "TABLE")
+                Next
+                Return table
+            End If
             Dim reader As OleDbDataReader = New OleDbCommand("SELECT name FROM sqlite_master WHERE type = 'table'", Me).ExecuteReader()
             While reader.Read()
                 table.Rows.Add(Nothing, Nothing, reader(0), "TABLE")
             End While
             Return table
+        End Function
+
+        ''' <summary>
+        ''' Every sheet as a table of one column per sheet column: numbers Double, text String, dates
+        ''' DateTime, an empty cell DBNull.
+        ''' </summary>
+        Private Shared Function ReadWorkbook(ByVal file As String) As DataSet
+            Dim book As New DataSet()
+            Using stream As IO.Stream = IO.File.OpenRead(file), reader As IExcelDataReader = ExcelReaderFactory.CreateBinaryReader(stream)
+                Do
+                    Dim sheet As DataTable = book.Tables.Add(reader.Name & "$")
+                    For i As Integer = 1 To reader.FieldCount
+                        sheet.Columns.Add("F" & i, GetType(Object))
+                    Next
+                    While reader.Read()
+                        Dim values(reader.FieldCount - 1) As Object
+                        For i As Integer = 0 To reader.FieldCount - 1
+                            values(i) = If(reader.GetValue(i), DBNull.Value)
+                        Next
+                        sheet.Rows.Add(values)
+                    End While
+                Loop While reader.NextResult()
+            End Using
+            Return book
         End Function
 
         ''' <summary>
@@ -146,6 +187,9 @@ Namespace Global.System.Data.OleDb
         ''' The whole result is read at once, so no statement stays open on the connection.
         ''' </summary>
         Public Function ExecuteReader() As OleDbDataReader
+            If connection.Workbook IsNot Nothing Then
+                Return ReadSheet()
+            End If
             Using command As SqliteCommand = ToSqlite(), reader As SqliteDataReader = command.ExecuteReader()
                 Dim rows As New List(Of Object())
                 While reader.Read()
@@ -159,6 +203,18 @@ Namespace Global.System.Data.OleDb
 
         Public Sub Dispose()
         End Sub
+
+        ''' <summary>
+        ''' SELECT * FROM [name$], a ] in the name doubled: every row of that sheet.
+        ''' </summary>
+        Private Function ReadSheet() As OleDbDataReader
+            Dim query As Match = Regex.Match(sql, "^\s*SELECT\s+\*\s+FROM\s+\[((?:[^\]]|\]\])*)\]\s*;?\s*$", RegexOptions.IgnoreCase)
+            Dim sheet As DataTable = If(query.Success, connection.Workbook.Tables(query.Groups(1).Value.Replace("]]", "]")), Nothing)
+            If sheet Is Nothing Then
+                Throw New InvalidOperationException("The sheet of '" & sql & "' is not in the workbook.")
+            End If
+            Return New OleDbDataReader(sheet.Rows.Cast(Of DataRow)().Select(Function(row) row.ItemArray).ToList(), sheet.Columns.Count)
+        End Function
 
         Private Function ToSqlite() As SqliteCommand
             Dim command As New SqliteCommand(Translate(sql), connection.Sqlite)

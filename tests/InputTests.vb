@@ -1,3 +1,5 @@
+Imports System.IO
+
 ''' <summary>
 ''' Jobs 3 and 4: choosing the input in frmInData.
 ''' </summary>
@@ -27,6 +29,33 @@ Public Class InputTests
         Assert.Equal("F002 (z)", main.dgvData.Columns(1).HeaderText)
         Assert.Equal({"x" & vbTab & "y", "1" & vbTab & "2", "4" & vbTab & "5"}, main.dgvData.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         Assert.Equal("表示は、入力データの先頭100件のみです。", main.tslStatus.Text)
+        Ui.Quit(main)
+    End Sub
+
+    <Fact>
+    Public Sub ChoosingAnExcelSheet()
+        ' Book.xls: sheets Data and Other; Data has an empty header cell and a repeated row.
+        Dim book As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "input")).FullName, "Book.xls")
+        File.Copy("Book.xls", book, True)
+        Dim sheets As New List(Of String)
+        Dim main As frmMain = Ui.Start()
+        Ui.Answer(Sub(f)
+                      Dim d As frmInData = CType(f, frmInData)
+                      d.chkFirst.Checked = True
+                      d.btnOpen.PerformClick()
+                      sheets.AddRange(d.cmbSheet.Items.Cast(Of String)())
+                      d.cmbSheet.SelectedIndex = 0
+                      d.btnOK.PerformClick()
+                  End Sub, Sub(f)
+                               f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = book
+                               Press("Open")(f)
+                           End Sub)
+        main.tsbInFile.PerformClick()
+        Assert.Equal({"Data", "Other"}, sheets)
+        Assert.Equal({"name", "F002", "city"}, FieldName)
+        Assert.Equal({"a", "1", "Tokyo"}, main.dgvData.Rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))
+        Assert.Equal(3, main.dgvData.Rows.Count)
+        Assert.Equal({"name,F002,city", "a,1,Tokyo", "b,2,Osaka"}, Ui.Dup(main, {1, 1, 1}, {1, 1, 1}))
         Ui.Quit(main)
     End Sub
 
