@@ -12,4 +12,14 @@ Public Class frmAbort
         Close()
     End Sub
 
+    ''' <summary>
+    ''' The runs pump events with Application.DoEvents, which under Mono passes no dialog key to the
+    ''' CancelButton, so the button takes Esc itself.
+    ''' </summary>
+    Private Sub btnAbort_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles btnAbort.KeyDown
+        If e.KeyCode = Keys.Escape Then
+            btnAbort.PerformClick()
+        End If
+    End Sub
+
 End Class

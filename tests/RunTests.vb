@@ -70,7 +70,7 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub StopButtonEndsTheRunAndExportsCompactTheWorkDatabase()
+    Public Sub EscEndsTheRunAndExportsCompactTheWorkDatabase()
         Dim lines As New List(Of String) From {"n,x"}
         For i As Integer = 1 To 1500
             lines.Add(i & ",some text to fill the work database " & i)
@@ -81,7 +81,8 @@ Public Class RunTests
         AddHandler stopper.Tick, Sub()
                                      For Each f As frmAbort In Application.OpenForms.OfType(Of frmAbort)().ToList()
                                          stopper.Stop()
-                                         f.btnAbort.PerformClick()
+                                         ' Esc, as the keyboard hands it to the focused 中止 button.
+                                         GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.btnAbort, {New KeyEventArgs(Keys.Escape)})
                                      Next
                                  End Sub
         stopper.Start()
