@@ -33,7 +33,7 @@ Public Class frmSortSet
             wField2.Items.Add(row("Display"))
         Next
         wField2.HeaderText = "データ型"
-        ' The data-bound combo column is inserted at the designer column's index before that
+        ' The combo column is inserted at the designer column's index before that
         ' column is removed, so index 1 stays the data type, index 2 the sort order and index 3
         ' the hidden field number.
         dgvField.Columns.Insert(dgvField.Columns(1).Index, wField2)
