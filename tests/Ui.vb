@@ -14,6 +14,7 @@ Module Ui
     Private ReadOnly pending As New Queue(Of Action(Of Form))
     Private ReadOnly handled As New HashSet(Of Form)
     Private timer As Timer
+    Private timerThread As Threading.Thread
     ''' <summary>
     ''' The text of each modal window answered: a message box's message, else the window's title.
     ''' </summary>
@@ -45,7 +46,9 @@ Module Ui
         For Each action As Action(Of Form) In actions
             pending.Enqueue(action)
         Next
-        If timer Is Nothing Then
+        ' A timer ticks on the thread that made it: each test thread gets its own.
+        If timer Is Nothing OrElse timerThread IsNot Threading.Thread.CurrentThread Then
+            timerThread = Threading.Thread.CurrentThread
             timer = New Timer() With {.Interval = 50}
             AddHandler timer.Tick, AddressOf Tick
             timer.Start()
