@@ -62,6 +62,15 @@ Module DupCehck
     End Function
 
     ''' <summary>
+    ''' Lists the Display texts of a code table in a combo column, in the table's order.
+    ''' </summary>
+    Public Sub ComboList(ByVal column As DataGridViewComboBoxColumn, ByVal table As DataTable)
+        For Each row As DataRow In table.Rows
+            column.Items.Add(row("Display"))
+        Next
+    End Sub
+
+    ''' <summary>
     ''' The code of a combo cell's text; 0 for an empty cell.
     ''' </summary>
     Public Function ComboCode(ByVal cell As DataGridViewCell) As Integer

@@ -53,9 +53,7 @@ Public Class frmDupSet
             ' replaces Column3. This keeps column 1 as the data type and column 2 as the
             ' aggregation method, the indexes that every Item(1, n) and Item(2, n) call relies on.
             sel1.DataPropertyName = "FieldType"                     'データテーブル(既存)との項目名の関連付け
-            For Each row As DataRow In dt1.Rows                     'コンボボックス用データの設定(表示用データ)
-                sel1.Items.Add(row("Display"))
-            Next
+            ComboList(sel1, dt1)                                    'コンボボックス用データの設定(表示用データ)
             sel1.HeaderText = "データ型"
 
             'コンボボックスを追加する
@@ -67,9 +65,7 @@ Public Class frmDupSet
             'コンボボックスの設定(集計方法)
             sel2 = New DataGridViewComboBoxColumn
             sel2.DataPropertyName = "SelField"                      'データテーブル(既存)との項目名の関連付け
-            For Each row As DataRow In dt2.Rows                     'コンボボックス用データの設定(表示用データ)
-                sel2.Items.Add(row("Display"))
-            Next
+            ComboList(sel2, dt2)                                    'コンボボックス用データの設定(表示用データ)
             sel2.HeaderText = "集計方法"
 
             'コンボボックスを追加する

@@ -29,9 +29,7 @@ Public Class frmSortSet
 
         Dim wField2 As New DataGridViewComboBoxColumn
         wField2.DataPropertyName = "FieldType"
-        For Each row As DataRow In wField.Rows
-            wField2.Items.Add(row("Display"))
-        Next
+        ComboList(wField2, wField)
         wField2.HeaderText = "データ型"
         ' The combo column is inserted at the designer column's index before that
         ' column is removed, so index 1 stays the data type, index 2 the sort order and index 3
@@ -41,9 +39,7 @@ Public Class frmSortSet
 
         Dim wSort2 As New DataGridViewComboBoxColumn
         wSort2.DataPropertyName = "SelField"
-        For Each row As DataRow In wSort.Rows
-            wSort2.Items.Add(row("Display"))
-        Next
+        ComboList(wSort2, wSort)
         wSort2.HeaderText = "並び替え順"
         dgvField.Columns.Insert(dgvField.Columns(2).Index, wSort2)
         dgvField.Columns.Remove("Column3")

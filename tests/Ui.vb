@@ -98,13 +98,6 @@ Module Ui
     End Sub
 
     ''' <summary>
-    ''' Runs a Private method of the program's form.
-    ''' </summary>
-    Public Function Run(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
-        Return target.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, args)
-    End Function
-
-    ''' <summary>
     ''' Writes a file of test input in the encoding that the program reads.
     ''' </summary>
     Public Function Input(ByVal name As String, ParamArray lines As String()) As String
