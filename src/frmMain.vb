@@ -478,7 +478,7 @@ Public Class frmMain
 
 
                     ' The row is joined with commas before it is passed to DataImport.
-                    Dim data As String = myReader(0)
+                    Dim data As String = myReader(0).ToString
                     For i As Integer = 1 To FieldCnt
                         data = data & "," & myReader(i)
                     Next

@@ -34,7 +34,7 @@ Public Class InputTests
 
     <Fact>
     Public Sub ChoosingAnExcelSheet()
-        ' Book.xls: sheets Data and Other; Data has an empty header cell and a repeated row.
+        ' Book.xls: sheets Data and Other; Data has an empty header cell, a repeated row and an empty first cell.
         Dim book As String = Path.Combine(Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "input")).FullName, "Book.xls")
         File.Copy("Book.xls", book, True)
         Dim sheets As New List(Of String)
@@ -54,8 +54,8 @@ Public Class InputTests
         Assert.Equal({"Data", "Other"}, sheets)
         Assert.Equal({"name", "F002", "city"}, FieldName)
         Assert.Equal({"a", "1", "Tokyo"}, main.dgvData.Rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))
-        Assert.Equal(3, main.dgvData.Rows.Count)
-        Assert.Equal({"name,F002,city", "a,1,Tokyo", "b,2,Osaka"}, Ui.Dup(main, {1, 1, 1}, {1, 1, 1}))
+        Assert.Equal(4, main.dgvData.Rows.Count)
+        Assert.Equal({"name,F002,city", "a,1,Tokyo", "b,2,Osaka", ",3,Nagoya"}, Ui.Dup(main, {1, 1, 1}, {1, 1, 1}))
         Ui.Quit(main)
     End Sub
 
