@@ -132,7 +132,7 @@ Public Class frmDupSet
 
             '選択されていなかったらエラー
             If ComboCode(Me.dgvField.Item(2, cnt)) = 0 Then
-                ' An empty combo cell compares equal to 0, so a row with no choice stops here.
+                ' An empty combo cell's code is 0, so a row with no choice stops here.
                 MessageBox.Show("集計方法を選択してください。", "★かんたん重複ソート★")
                 Me.dgvField.CurrentCell = Me.dgvField.Item(2, cnt)
                 Return
