@@ -1077,7 +1077,8 @@ Public Class frmMain
                 wtr.Close()
             End If
 
-            DataExport = True
+            ' A stop while writing leaves a cut-short file, which is reported as a stopped run.
+            DataExport = Not fStop
             cmd.Dispose()
             MDBConn.Close()
 

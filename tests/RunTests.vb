@@ -77,9 +77,10 @@ Public Class RunTests
         Next
         Dim big As String = Ui.Input("big.csv", lines.ToArray())
         Dim main As frmMain = Ui.Start(big)
+        Dim whileWriting As Boolean = False
         Dim stopper As New Timer() With {.Interval = 20}
         AddHandler stopper.Tick, Sub()
-                                     For Each f As frmAbort In Application.OpenForms.OfType(Of frmAbort)().ToList()
+                                     For Each f As frmAbort In Application.OpenForms.OfType(Of frmAbort)().Where(Function(a) WriteCnt > 0 Or Not whileWriting).ToList()
                                          stopper.Stop()
                                          ' Esc, as the keyboard hands it to the focused 中止 button.
                                          GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.btnAbort, {New KeyEventArgs(Keys.Escape)})
@@ -89,6 +90,11 @@ Public Class RunTests
         Assert.Null(Ui.Sort(main, {New Integer() {0, 2, 1}}))
         Assert.Equal("処理は中断されました。", Ui.Seen.Last())
         Assert.InRange(ReadCnt, 0, 1499)
+        ' A stop while the output is written leaves a cut-short file and says so.
+        whileWriting = True
+        stopper.Start()
+        Assert.InRange(Ui.Sort(main, {New Integer() {0, 2, 1}}).Length, 2, 1500)
+        Assert.Equal("処理は中断されました。", Ui.Seen.Last())
 
         ' The big table is dropped at the next run, and the compaction after its export frees its pages.
         Assert.Equal(1501, Ui.Sort(main, {New Integer() {0, 2, 1}}).Length)
