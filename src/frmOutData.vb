@@ -113,6 +113,8 @@ Public Class frmOutData
     End Sub
 
     Private Sub txtFileName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtFileName.TextChanged
+        ' A name typed by hand is checked again in btnOk; btnOpen sets the flag after this.
+        fCheckExists = False ' 存在チェックを行う
         ' Any edit to the file name resets the sheet name to the default. The match is
         ' case-sensitive, so ".XLS" gets no sheet name.
         If Path.GetExtension(txtFileName.Text) = ".xls" Then

@@ -13,6 +13,25 @@ Public Class RunTests
         Assert.Equal({"name,city,n", "abc,Tokyo,4", "xyz,Osaka,2", "abc,Kyoto,4"}, output)
         Assert.Matches("入力データ\s+4件, エラーデータ =\s+0件, 出力データ =\s+3件", Ui.Seen.Last())
         Assert.Contains("DELETE Nomal End", File.ReadAllText(Log))
+
+        ' A name typed over the one browsed to is asked about when that file exists.
+        Dim done As String = main.lblOutFile.Text
+        Dim shown As frmOutData = Nothing
+        Ui.Answer(Press("次へ >>"), Sub(f)
+                                       Dim o As frmOutData = CType(f, frmOutData)
+                                       shown = o
+                                       o.btnOpen.PerformClick()
+                                       o.txtFileName.Text = done
+                                       o.btnOk.PerformClick()
+                                       o.btnCancel.PerformClick()
+                                   End Sub, Sub(f)
+                                                f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = done & ".new"
+                                                Press("Save")(f)
+                                            End Sub, Press("No"))
+        main.tsbDup.PerformClick()
+        ' Let go with the windows that it owns, before Mono's finalizers could lay it out after GDI+ is gone.
+        shown.Dispose()
+        Assert.Equal("ファイル " & done & "は既に存在します。" & vbCr & "置き換えますか？", Ui.Seen.Last())
         Ui.Quit(main)
     End Sub
 
