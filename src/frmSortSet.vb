@@ -62,7 +62,9 @@ Public Class frmSortSet
                     wFieldView(SortField(i)) = False
                 End If
             Next
-        Else
+        End If
+        ' With no key shown, there is nothing to remove.
+        If dgvField.Rows.Count = 0 Then
             btnDel.Enabled = False
             btnAllDel.Enabled = False
         End If

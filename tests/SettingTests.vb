@@ -104,8 +104,13 @@ Public Class SettingTests
                       d.btnCancel.PerformClick()
                   End Sub, ok, ok, ok, ok)
         main.tsbDup.PerformClick()
+        ' Saved keys beyond the fields of this input show no row, and nothing to remove.
+        SortField = {5}
+        SortType = {1}
+        SortWhere = {1}
         Ui.Answer(Sub(f)
                       Dim d As frmSortSet = CType(f, frmSortSet)
+                      d.btnDel.PerformClick()
                       d.btnAllDel.PerformClick()
                       d.btnNext.PerformClick()
                       d.btnCancel.PerformClick()
