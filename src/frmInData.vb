@@ -339,6 +339,7 @@ Public Class frmInData
             Dim cmd As New OleDb.OleDbCommand("SELECT * FROM [" & Replace(CStr(cmbSheet.SelectedItem), "]", "]]") & "$]", cnt)
             Dim rd As System.Data.OleDb.OleDbDataReader
             Dim i As Integer
+            Dim j As Integer
             Dim wmsg As String
             rd = cmd.ExecuteReader()
 
@@ -360,11 +361,17 @@ Public Class frmInData
             If FieldCnt > 252 Then
                 FieldCnt = 252   'レコード最大項目数
             End If
+            If IsNothing(FieldType) = True Then
+                j = 0
+            Else
+                j = FieldType.Length
+            End If
             ReDim Preserve FieldName(FieldCnt)
             ReDim Preserve FieldType(FieldCnt)
             ReDim Preserve FieldWhere(FieldCnt)
 
-            ' Names always come from the first sheet row, whatever chkFirst says.
+            ' Names always come from the first sheet row, whatever chkFirst says. As in
+            ' ReadFirstRec, only slots added by this read get the default settings.
             rd.Read()
             For i = 0 To FieldCnt   '項目数分入力
                 If i <= rd.FieldCount Then
@@ -375,6 +382,10 @@ Public Class frmInData
                     Else
                         FieldName(i) = CStr(rd(i))
                     End If
+                End If
+                If i >= j Then
+                    FieldType(i) = 1     '文字型
+                    FieldWhere(i) = 4    '読み文字
                 End If
             Next
 

@@ -39,6 +39,8 @@ Public Class InputTests
         File.Copy("Book.xls", book, True)
         Dim sheets As New List(Of String)
         Dim main As frmMain = Ui.Start()
+        FieldType = Nothing
+        FieldWhere = Nothing
         Ui.Answer(Sub(f)
                       Dim d As frmInData = CType(f, frmInData)
                       d.chkFirst.Checked = True
@@ -53,6 +55,9 @@ Public Class InputTests
         main.tsbInFile.PerformClick()
         Assert.Equal({"Data", "Other"}, sheets)
         Assert.Equal({"name", "F002", "city"}, FieldName)
+        ' New fields get the defaults that a text input gives them.
+        Assert.Equal({1, 1, 1}, FieldType)
+        Assert.Equal({4, 4, 4}, FieldWhere)
         Assert.Equal({"a", "1", "Tokyo"}, main.dgvData.Rows(0).Cells.Cast(Of DataGridViewCell)().Select(Function(c) CStr(c.Value)))
         Assert.Equal(4, main.dgvData.Rows.Count)
         Assert.Equal({"name,F002,city", "a,1,Tokyo", "b,2,Osaka", ",3,Nagoya"}, Ui.Dup(main, {1, 1, 1}, {1, 1, 1}))
