@@ -155,12 +155,6 @@ Public Class frmDupSet
                         Return
                     End If
             End Select
-
-            '各項目の条件設定をPublic変数へ保存
-            FieldType(cnt) = ComboCode(Me.dgvField.Item(1, cnt))     'データ型
-            ' Each row is saved as soon as it passes, so rows before a failing row are already
-            ' stored when validation returns.
-            FieldWhere(cnt) = ComboCode(Me.dgvField.Item(2, cnt))    '集計方法
         Next cnt
 
         'キーがなければエラー
@@ -170,6 +164,14 @@ Public Class frmDupSet
             Me.dgvField.CurrentCell = Me.dgvField.Item(2, 0)
             Return
         End If
+
+        ' The rows are saved only once every check has passed, so Cancel after a refused Next
+        ' keeps the settings as they were.
+        For cnt = 0 To Me.dgvField.Rows.Count - 1
+            '各項目の条件設定をPublic変数へ保存
+            FieldType(cnt) = ComboCode(Me.dgvField.Item(1, cnt))     'データ型
+            FieldWhere(cnt) = ComboCode(Me.dgvField.Item(2, cnt))    '集計方法
+        Next cnt
 
         ' Setting DialogResult closes the modal dialog. This is reached only when every check
         ' passes.
