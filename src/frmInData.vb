@@ -149,6 +149,7 @@ Public Class frmInData
             If chkAuto.Checked = True Then    '自動判定
                 spc = SplitChecker(sBuff)
                 If spc = -1 Then
+                    sr.Close()
                     Exit Try
                 ElseIf spc = 1 Then
                     fSplitTab = True
@@ -193,6 +194,7 @@ Public Class frmInData
                                     MessageBoxButtons.OKCancel, _
                                     MessageBoxIcon.Information)
                     If i = vbCancel Then
+                        sr.Close()
                         Exit Try
                     End If
 
@@ -351,6 +353,7 @@ Public Class frmInData
                                 MessageBoxButtons.OKCancel, _
                                 MessageBoxIcon.Information)
                 If i = vbCancel Then
+                    cnt.Close()
                     Return False
                 End If
 

@@ -305,8 +305,9 @@ Public Class frmMain
             rdr.Close()
         Catch ex As Exception
             ' On any failure the grid is left with no columns, so a half-built preview is never
-            ' shown.
+            ' shown, and the file is let go.
             dgvData.ColumnCount = 0
+            If rdr IsNot Nothing Then rdr.Close()
             MakeLogList("InDataView", ex.Message)
         End Try
 
@@ -696,6 +697,7 @@ Public Class frmMain
                     End If
 
             End Select
+            dr.Close()
 
             Return True
         Catch ex As Exception
@@ -1198,6 +1200,7 @@ Public Class frmMain
             wLine = rdr.ReadLine
             wRtn = SplitChecker(wLine)
             If wRtn = -1 Then
+                rdr.Close()
                 Exit Function
             End If
             If wRtn = 1 Then
@@ -1221,6 +1224,7 @@ Public Class frmMain
                 If hdData.GetUpperBound(0) > 252 Then
                     wMsg = "項目数が " & 254 & " 個以上あります。 処理を続けますか？"
                     If MessageBox.Show(wMsg, "★かんたん重複ソート★", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) = Windows.Forms.DialogResult.Cancel Then
+                        rdr.Close()
                         Exit Function
                     End If
                 End If

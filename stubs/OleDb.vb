@@ -303,6 +303,12 @@ Namespace Global.System.Data.OleDb
                 Return rows(position)(ordinal)
             End Get
         End Property
+
+        ''' <summary>
+        ''' The rows were read whole, so nothing is left open to release.
+        ''' </summary>
+        Public Sub Close()
+        End Sub
     End Class
 
 End Namespace
