@@ -65,7 +65,7 @@ Public Class frmInData
 
             txtFileName.Text = cofd.FileName
 
-            If System.IO.Path.GetExtension(txtFileName.Text) = ".xls" Then
+            If LCase(System.IO.Path.GetExtension(txtFileName.Text)) = ".xls" Then
                 GetSheetName()
                 chkAuto.Checked = True
                 chkAuto.Enabled = False
@@ -103,7 +103,7 @@ Public Class frmInData
         ' Both flags are cleared so the text read sets exactly one. For Excel both stay False.
         fSplitTab = False
         fSplitCom = False
-        If System.IO.Path.GetExtension(txtFileName.Text) = ".xls" Then
+        If LCase(System.IO.Path.GetExtension(txtFileName.Text)) = ".xls" Then
             If ReadXlsRec() = False Then
                 Exit Sub
             End If

@@ -134,9 +134,9 @@ Public Class frmMain
             tsbSort.Enabled = True
             WriteSetting("FILE")
 
-            ' Only the exact extension ".xls" goes through the Excel provider. Any other name is
-            ' read as delimited text.
-            If Path.GetExtension(InFileName) = ".xls" Then
+            ' Only the extension ".xls", in any case, goes through the Excel provider. Any other
+            ' name is read as delimited text.
+            If LCase(Path.GetExtension(InFileName)) = ".xls" Then
                 ExcelView()
             Else
                 InDataView()
@@ -542,7 +542,7 @@ Public Class frmMain
             Me.Refresh()
             Dim wRtn As Boolean
             ' The extension decides the reader in the same way as in the preview.
-            If Path.GetExtension(InFileName) = ".xls" Then
+            If LCase(Path.GetExtension(InFileName)) = ".xls" Then
                 wRtn = ExcelRead()
             Else
                 wRtn = DataReader()
