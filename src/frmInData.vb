@@ -275,7 +275,7 @@ Public Class frmInData
     Private Function GetSheetName() As Boolean
         Dim rtn As Boolean
         Try
-            If System.IO.Path.GetExtension(txtFileName.Text) = ".xls" Then
+            If LCase(System.IO.Path.GetExtension(txtFileName.Text)) = ".xls" Then
                 If System.IO.File.Exists(txtFileName.Text) = True Then
                     'Excel シートの取得
                     Dim dr As DataRow
@@ -395,7 +395,8 @@ Public Class frmInData
             rtn = True
             cnt.Close()
         Catch ex As Exception
-            ' On failure the dialog stays open without a message.
+            ' On failure the message is shown and the dialog stays open.
+            MessageBox.Show(ex.Message, "★かんたん重複ソート★", MessageBoxButtons.OK, MessageBoxIcon.Error)
             rtn = False
         End Try
         Return rtn
