@@ -99,7 +99,8 @@ Public Class RunTests
         Dim whileWriting As Boolean = False
         Dim stopper As New Timer() With {.Interval = 20}
         AddHandler stopper.Tick, Sub()
-                                     For Each f As frmAbort In Application.OpenForms.OfType(Of frmAbort)().Where(Function(a) WriteCnt > 0 Or Not whileWriting).ToList()
+                                     If whileWriting And WriteCnt = 0 Then Return
+                                     For Each f As frmAbort In Application.OpenForms.OfType(Of frmAbort)().ToList()
                                          stopper.Stop()
                                          ' Esc, as the keyboard hands it to the focused 中止 button.
                                          GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.btnAbort, {New KeyEventArgs(Keys.Escape)})
