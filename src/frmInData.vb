@@ -184,9 +184,9 @@ Public Class frmInData
                     tabData2 = Split(rowData, ",")
                 End If
 
-                ' An upper bound above 252 means at least 254 fields, which matches the number in
-                ' the prompt.
-                If tabData.GetUpperBound(0) > 252 Then
+                ' An upper bound above MaxField (252) means at least 254 fields, which matches the
+                ' number in the prompt.
+                If tabData.GetUpperBound(0) > MaxField Then
                     'データが多いです
                     wmsg = "項目数が " & CStr(254) & " 個以上あります。 処理を続けますか？"
                     i = MessageBox.Show(wmsg, _
@@ -212,8 +212,8 @@ Public Class frmInData
                 Else
                     FieldCnt = tabData.GetUpperBound(0)
                 End If
-                If FieldCnt > 252 Then
-                    FieldCnt = 252   'レコード最大項目数
+                If FieldCnt > MaxField Then
+                    FieldCnt = MaxField   'レコード最大項目数
                 End If
                 ReDim Preserve FieldName(FieldCnt)
                 ReDim Preserve FieldType(FieldCnt)
@@ -345,7 +345,7 @@ Public Class frmInData
             Dim wmsg As String
             rd = cmd.ExecuteReader()
 
-            If rd.FieldCount > 252 Then
+            If rd.FieldCount > MaxField Then
                 'データが多いです
                 wmsg = "項目数が " & CStr(254) & " 個以上あります。 処理を続けますか？"
                 i = MessageBox.Show(wmsg, _
@@ -359,10 +359,10 @@ Public Class frmInData
 
             End If
 
-            ' Capping at 252 keeps at most 253 columns, indices 0 to 252.
+            ' Capping at MaxField keeps at most 253 columns, indices 0 to 252.
             FieldCnt = rd.FieldCount - 1
-            If FieldCnt > 252 Then
-                FieldCnt = 252   'レコード最大項目数
+            If FieldCnt > MaxField Then
+                FieldCnt = MaxField   'レコード最大項目数
             End If
             If IsNothing(FieldType) = True Then
                 j = 0

@@ -1221,7 +1221,7 @@ Public Class frmMain
                 Else
                     dtData = Split(rdr.ReadLine, ",")
                 End If
-                If hdData.GetUpperBound(0) > 252 Then
+                If hdData.GetUpperBound(0) > MaxField Then
                     wMsg = "項目数が " & 254 & " 個以上あります。 処理を続けますか？"
                     If MessageBox.Show(wMsg, "★かんたん重複ソート★", MessageBoxButtons.OKCancel, MessageBoxIcon.Asterisk) = Windows.Forms.DialogResult.Cancel Then
                         rdr.Close()
@@ -1241,10 +1241,10 @@ Public Class frmMain
                 Else
                     FieldCnt = hdData.GetUpperBound(0)
                 End If
-                ' FieldCnt is a zero-based upper bound. Capping it at 252 keeps T_Data at no more
-                ' than 253 data fields plus FKey, which fits within Jet's 255-field table limit.
-                If FieldCnt > 252 Then
-                    FieldCnt = 252
+                ' FieldCnt is a zero-based upper bound. Capping it at MaxField (252) keeps T_Data at
+                ' no more than 253 data fields plus FKey, which fits within Jet's 255-field table limit.
+                If FieldCnt > MaxField Then
+                    FieldCnt = MaxField
                 End If
                 ReDim Preserve FieldName(FieldCnt)
                 ReDim Preserve FieldType(FieldCnt)
