@@ -188,7 +188,7 @@ Public Class frmInData
                 ' number in the prompt.
                 If tabData.GetUpperBound(0) > MaxField Then
                     'データが多いです
-                    wmsg = "項目数が " & CStr(254) & " 個以上あります。 処理を続けますか？"
+                    wmsg = "項目数が " & 254 & " 個以上あります。 処理を続けますか？"
                     i = MessageBox.Show(wmsg, _
                                     "★かんたん重複ソート★", _
                                     MessageBoxButtons.OKCancel, _
@@ -347,7 +347,7 @@ Public Class frmInData
 
             If rd.FieldCount > MaxField Then
                 'データが多いです
-                wmsg = "項目数が " & CStr(254) & " 個以上あります。 処理を続けますか？"
+                wmsg = "項目数が " & 254 & " 個以上あります。 処理を続けますか？"
                 i = MessageBox.Show(wmsg, _
                                 "★かんたん重複ソート★", _
                                 MessageBoxButtons.OKCancel, _

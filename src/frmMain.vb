@@ -814,7 +814,7 @@ Public Class frmMain
             Next
 
             Dim sql As String
-            sql = "CREATE TABLE T_Data (" & String.Format("FKey Integer")
+            sql = "CREATE TABLE T_Data (FKey Integer"
             Dim i As Integer
             Dim wType As String
             For i = 0 To FieldCnt
