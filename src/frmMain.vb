@@ -335,10 +335,6 @@ Public Class frmMain
             '接続
             myConn1.Open()
 
-            'DataSetオブジェクトの作成
-            Dim myDS As System.Data.DataSet
-            myDS = New System.Data.DataSet("indata")
-
             'サンプルテーブルのレコードを抽出するためのSQL文
             Dim mySelectQuery As String
             ' The "$" suffix addresses the whole worksheet by name.
@@ -397,7 +393,6 @@ Public Class frmMain
         Try
 
             ReadCnt = 0
-            Dim wHead As Boolean = True
             Dim fFrist As Boolean = fFirstRec
             Dim rdr As New System.IO.StreamReader(InFileName, System.Text.Encoding.Default)
 
@@ -448,17 +443,12 @@ Public Class frmMain
         Try
 
             ReadCnt = 0
-            Dim wHead As Boolean = True
             Dim fFrist As Boolean = fFirstRec
             Dim myConn1 As New System.Data.OleDb.OleDbConnection()
             myConn1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & InFileName & "; Extended Properties=""Excel 8.0;HDR=NO;"""
 
             '接続
             myConn1.Open()
-
-            'DataSetオブジェクトの作成
-            Dim myDS As System.Data.DataSet
-            myDS = New System.Data.DataSet("indata")
 
             'サンプルテーブルのレコードを抽出するためのSQL文
             Dim mySelectQuery As String
@@ -716,7 +706,6 @@ Public Class frmMain
             Dim sql As String
             Dim i As Integer
             Dim k As Integer
-            Dim j As Integer
             Select Case wKind
                 Case "FILE"
                     '既存のものを削除してから
