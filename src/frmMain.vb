@@ -251,23 +251,23 @@ Public Class frmMain
     Private Function InDataView() As Boolean
         '先頭100件を画面に表示
         Dim rdr As System.IO.StreamReader
-        Dim fFrist As Boolean
+        Dim fFirst As Boolean
         Dim cnt As Integer
         Dim splitData As String()
         Dim i As Integer
         Dim hd_str As String
         Dim wHead As Boolean = True
         Try
-            fFrist = fFirstRec
+            fFirst = fFirstRec
             cnt = 0
             rdr = New System.IO.StreamReader(InFileName, System.Text.Encoding.Default)
 
             ' The preview stops after 100 data lines. The header line is skipped first and not
             ' counted.
             While Not (rdr.Peek = -1 Or cnt >= 100)
-                If fFrist = True Then
+                If fFirst = True Then
                     rdr.ReadLine()
-                    fFrist = False
+                    fFirst = False
                 Else
                     If fSplitTab = True Then
                         splitData = Split(rdr.ReadLine, vbTab)
@@ -318,16 +318,16 @@ Public Class frmMain
     ''' </summary>
     Private Function ExcelView() As Boolean
         '先頭100件を画面に表示
-        Dim fFrist As Boolean
+        Dim fFirst As Boolean
         Dim wHead As Boolean = True
         Dim i As Integer
         Dim hd_str As String
         Dim cnt As Integer
         Try
-            fFrist = fFirstRec
+            fFirst = fFirstRec
             cnt = 0
             Dim myConn1 As New System.Data.OleDb.OleDbConnection()
-            ' HDR=NO returns the sheet's first row as data. The header row is skipped by fFrist
+            ' HDR=NO returns the sheet's first row as data. The header row is skipped by fFirst
             ' instead.
             myConn1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & InFileName & "; Extended Properties=""Excel 8.0;HDR=NO;"""
 
@@ -347,8 +347,8 @@ Public Class frmMain
             Dim myReader As System.Data.OleDb.OleDbDataReader = _
                 myCommand.ExecuteReader()
             While myReader.Read And cnt < 100
-                If fFrist = True Then
-                    fFrist = Not fFrist
+                If fFirst = True Then
+                    fFirst = Not fFirst
                 Else
                     If wHead = True Then
 
@@ -393,14 +393,14 @@ Public Class frmMain
         Try
 
             ReadCnt = 0
-            Dim fFrist As Boolean = fFirstRec
+            Dim fFirst As Boolean = fFirstRec
             Dim rdr As New System.IO.StreamReader(InFileName, System.Text.Encoding.Default)
 
             While rdr.Peek <> -1
                 Dim data As String
-                If fFrist = True Then
+                If fFirst = True Then
                     rdr.ReadLine()
-                    fFrist = False
+                    fFirst = False
                 Else
                     ReadCnt = ReadCnt + 1
                     If ReadCnt Mod 100 = 0 Then
@@ -443,7 +443,7 @@ Public Class frmMain
         Try
 
             ReadCnt = 0
-            Dim fFrist As Boolean = fFirstRec
+            Dim fFirst As Boolean = fFirstRec
             Dim myConn1 As New System.Data.OleDb.OleDbConnection()
             myConn1.ConnectionString = "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & InFileName & "; Extended Properties=""Excel 8.0;HDR=NO;"""
 
@@ -458,8 +458,8 @@ Public Class frmMain
             Dim myReader As System.Data.OleDb.OleDbDataReader = _
                 myCommand.ExecuteReader()
             While myReader.Read
-                If fFrist = True Then
-                    fFrist = Not fFrist
+                If fFirst = True Then
+                    fFirst = Not fFirst
                 Else
                     ReadCnt = ReadCnt + 1
                     If ReadCnt Mod 100 = 0 Then
