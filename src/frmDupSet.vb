@@ -124,7 +124,7 @@ Public Class frmDupSet
     '***************************************************************************************************
     Private Sub btnNext_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnNext.Click
         ' This counts the rows whose aggregation is 1. At least one key is required.
-        Dim key_js As Integer = 0
+        Dim keyCnt As Integer = 0
         Dim cnt As Integer
 
         '全行チェック
@@ -141,7 +141,7 @@ Public Class frmDupSet
             ' Codes 4, 5 and 8 pass for any data type.
             Select Case ComboCode(Me.dgvField.Item(2, cnt))
                 Case 1
-                    key_js = key_js + 1
+                    keyCnt = keyCnt + 1
                 Case 2, 3                               'MAX or MIN
                     If ComboCode(Me.dgvField.Item(1, cnt)) = 4 Then
                         MessageBox.Show("データ型が「メモ」の場合は、集計方法に集計関数を指定できません。", "★かんたん重複ソート★")
@@ -158,7 +158,7 @@ Public Class frmDupSet
         Next cnt
 
         'キーがなければエラー
-        If key_js = 0 Then
+        If keyCnt = 0 Then
             MessageBox.Show("キーとなる項目が指定されていません。", "★かんたん重複ソート★")
             ' Focus goes to the first row, so the grid needs at least one row here.
             Me.dgvField.CurrentCell = Me.dgvField.Item(2, 0)
