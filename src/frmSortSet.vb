@@ -188,9 +188,9 @@ Public Class frmSortSet
         'フィールド名のリストの内容を消去する
         lbFields.Items.Clear()
         'フィールド名のリストにデータを設定する
-        For fuid As Integer = 0 To FieldCnt
-            If wFieldView(fuid) = True Then
-                lbFields.Items.Add(String.Format("F{0,3:000} ({1})", fuid + 1, FieldName(fuid)))
+        For i As Integer = 0 To FieldCnt
+            If wFieldView(i) = True Then
+                lbFields.Items.Add(String.Format("F{0,3:000} ({1})", i + 1, FieldName(i)))
             End If
         Next
     End Sub
