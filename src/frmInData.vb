@@ -281,18 +281,18 @@ Public Class frmInData
                     Dim dr As DataRow
                     Dim dt As DataTable
                     Dim NoSel As Integer
-                    Dim cnt As System.Data.OleDb.OleDbConnection
+                    Dim conn As System.Data.OleDb.OleDbConnection
                     Dim sSheet As String
                     cmbSheet.Items.Clear()
 
-                    cnt = New System.Data.OleDb.OleDbConnection
-                    cnt.ConnectionString = _
+                    conn = New System.Data.OleDb.OleDbConnection
+                    conn.ConnectionString = _
                     "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & _
                      txtFileName.Text & "; Extended Properties=""Excel 8.0;HDR=NO;"""
 
-                    cnt.Open()
+                    conn.Open()
                     NoSel = 0
-                    dt = cnt.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, _
+                    dt = conn.GetOleDbSchemaTable(OleDb.OleDbSchemaGuid.Tables, _
                     New Object() {Nothing, Nothing, Nothing, "TABLE"})
                     For Each dr In dt.Rows
                         ' Column 2 of the schema row is the table name. Jet lists worksheets with
@@ -309,7 +309,7 @@ Public Class frmInData
                     cmbSheet.SelectedIndex = NoSel
                     cmbSheet.Enabled = True
                     rtn = True
-                    cnt.Close()
+                    conn.Close()
                 Else
                     MessageBox.Show("ファイルが見つかりません。確認してください。", "★かんたん重複ソート★")
                     rtn = False
@@ -331,14 +331,14 @@ Public Class frmInData
     Private Function ReadXlsRec() As Boolean
         Dim rtn As Boolean
         Try
-            Dim cnt As New System.Data.OleDb.OleDbConnection
-            cnt.ConnectionString = _
+            Dim conn As New System.Data.OleDb.OleDbConnection
+            conn.ConnectionString = _
             "Provider=Microsoft.Jet.OLEDB.4.0; Data Source=" & _
              txtFileName.Text & "; Extended Properties=""Excel 8.0;HDR=NO;"""
-            cnt.Open()
+            conn.Open()
 
             '選択シートの全ての行を取得
-            Dim cmd As New OleDb.OleDbCommand("SELECT * FROM [" & Replace(CStr(cmbSheet.SelectedItem), "]", "]]") & "$]", cnt)
+            Dim cmd As New OleDb.OleDbCommand("SELECT * FROM [" & Replace(CStr(cmbSheet.SelectedItem), "]", "]]") & "$]", conn)
             Dim rd As System.Data.OleDb.OleDbDataReader
             Dim i As Integer
             Dim j As Integer
@@ -353,7 +353,7 @@ Public Class frmInData
                                 MessageBoxButtons.OKCancel, _
                                 MessageBoxIcon.Information)
                 If i = vbCancel Then
-                    cnt.Close()
+                    conn.Close()
                     Return False
                 End If
 
@@ -393,7 +393,7 @@ Public Class frmInData
             Next
 
             rtn = True
-            cnt.Close()
+            conn.Close()
         Catch ex As Exception
             ' On failure the message is shown and the dialog stays open.
             MessageBox.Show(ex.Message, "★かんたん重複ソート★", MessageBoxButtons.OK, MessageBoxIcon.Error)
