@@ -142,7 +142,7 @@ Public Class frmInData
 
             Dim sr As System.IO.StreamReader = New System.IO.StreamReader(txtFileName.Text, System.Text.Encoding.Default)
             Dim sBuff As String = sr.ReadLine()
-            Dim tabData() As String
+            Dim hdData() As String
             Dim wmsg As String
             Dim spc As Integer
 
@@ -167,26 +167,26 @@ Public Class frmInData
             Dim i As Integer
             Dim j As Integer
             If fSplitTab = True Then
-                tabData = Split(sBuff, vbTab)
+                hdData = Split(sBuff, vbTab)
             Else
-                tabData = Split(sBuff, ",")
+                hdData = Split(sBuff, ",")
             End If
             ' A second line is required. A file holding only a header row is reported as having no
             ' data.
             If sr.Peek() <> -1 Then
 
-                Dim tabData2() As String
+                Dim dtData() As String
                 Dim rowData As String = sr.ReadLine()
 
                 If fSplitTab = True Then
-                    tabData2 = Split(rowData, vbTab)
+                    dtData = Split(rowData, vbTab)
                 Else
-                    tabData2 = Split(rowData, ",")
+                    dtData = Split(rowData, ",")
                 End If
 
                 ' An upper bound above MaxField (252) means at least 254 fields, which matches the
                 ' number in the prompt.
-                If tabData.GetUpperBound(0) > MaxField Then
+                If hdData.GetUpperBound(0) > MaxField Then
                     'データが多いです
                     wmsg = "項目数が " & 254 & " 個以上あります。 処理を続けますか？"
                     i = MessageBox.Show(wmsg, _
@@ -207,10 +207,10 @@ Public Class frmInData
                 ' FieldCnt is an upper index, not a count. It takes the wider of the header row
                 ' and the first data row, so data columns beyond the header still get slots. For
                 ' example, 3 headers and 5 data values give FieldCnt = 4.
-                If tabData2.GetUpperBound(0) > tabData.GetUpperBound(0) Then
-                    FieldCnt = tabData2.GetUpperBound(0)
+                If dtData.GetUpperBound(0) > hdData.GetUpperBound(0) Then
+                    FieldCnt = dtData.GetUpperBound(0)
                 Else
-                    FieldCnt = tabData.GetUpperBound(0)
+                    FieldCnt = hdData.GetUpperBound(0)
                 End If
                 If FieldCnt > MaxField Then
                     FieldCnt = MaxField   'レコード最大項目数
@@ -221,8 +221,8 @@ Public Class frmInData
 
                 For i = 0 To FieldCnt   '項目数分入力
                     ' Slots past the header width keep whatever name ReDim Preserve left there.
-                    If i <= tabData.GetUpperBound(0) Then
-                        FieldName(i) = tabData(i)
+                    If i <= hdData.GetUpperBound(0) Then
+                        FieldName(i) = hdData(i)
                     End If
                     ' j is the slot count before this read. Only newly added slots get default
                     ' settings, so type and condition choices made earlier survive a reload of a
