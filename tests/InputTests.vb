@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Jobs 3 and 4: choosing the input in frmInData.
+''' Choosing the input in frmInData.
 ''' </summary>
 Public Class InputTests
 

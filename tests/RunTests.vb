@@ -1,8 +1,8 @@
 Imports System.IO
 
 ''' <summary>
-''' Jobs 5, 6, 7, 8 and 12: duplicate removal, sort, import errors, stopping and compaction, with the
-''' work database's rules that the runs rest on.
+''' Duplicate removal, sort, import errors, stopping and compaction, with the work database's rules
+''' that the runs rest on.
 ''' </summary>
 Public Class RunTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 9 and the settings screens that jobs 5 and 6 rest on.
+''' Settings that come back after a restart, and the settings screens that the runs rest on.
 ''' </summary>
 Public Class SettingTests
 

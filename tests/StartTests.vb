@@ -3,7 +3,7 @@ Imports System.IO
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Jobs 1, 2, 10, 11 and 13: the main window's start, its command line, its openers and its close.
+''' The main window's start, its command line, its openers and its close.
 ''' </summary>
 Public Class StartTests
 
