@@ -295,6 +295,7 @@ Public Class frmMain
                         wHead = False
 
                     End If
+                    If splitData.GetUpperBound(0) > FieldCnt Then ReDim Preserve splitData(FieldCnt)
                     dgvData.Rows.Add(splitData)
                     cnt = cnt + 1
                 End If

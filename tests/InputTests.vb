@@ -7,7 +7,7 @@ Public Class InputTests
 
     <Fact>
     Public Sub ChoosingATextInput()
-        Dim input As String = Ui.Input("chosen.txt", "x" & vbTab & "y,z", "1" & vbTab & "2,3", "4" & vbTab & "5,6")
+        Dim input As String = Ui.Input("chosen.txt", "x" & vbTab & "y,z", "1" & vbTab & "2,3", "4" & vbTab & "5,6", "7" & vbTab & "8,9,10")
         Dim main As frmMain = Ui.Start()
         Ui.Answer(Sub(f)
                       Dim d As frmInData = CType(f, frmInData)
@@ -27,7 +27,7 @@ Public Class InputTests
         Assert.Equal(input, main.lblInFile.Text)
         Assert.Equal(input.Replace("chosen.txt", "chosen_" & Now.ToString("yyyyMMdd") & ".csv"), main.lblOutFile.Text)
         Assert.Equal("F002 (z)", main.dgvData.Columns(1).HeaderText)
-        Assert.Equal({"x" & vbTab & "y", "1" & vbTab & "2", "4" & vbTab & "5"}, main.dgvData.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
+        Assert.Equal({"x" & vbTab & "y", "1" & vbTab & "2", "4" & vbTab & "5", "7" & vbTab & "8"}, main.dgvData.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         Assert.Equal("表示は、入力データの先頭100件のみです。", main.tslStatus.Text)
         Ui.Quit(main)
     End Sub
