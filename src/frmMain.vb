@@ -127,6 +127,7 @@ Public Class frmMain
                 tsbCheck.Enabled = False
             End If
 
+            If dgvData.RowCount > 0 Then dgvData.CurrentCell = dgvData(0, 0)
             dgvData.Rows.Clear()
             lblInFile.Text = InFileName
 

@@ -8,7 +8,8 @@ Public Class InputTests
     <Fact>
     Public Sub ChoosingATextInput()
         Dim input As String = Ui.Input("chosen.txt", "x" & vbTab & "y,z", "1" & vbTab & "2,3", "4" & vbTab & "5,6", "7" & vbTab & "8,9,10")
-        Dim main As frmMain = Ui.Start()
+        Dim main As frmMain = Ui.Start(Ui.Input("wide.csv", New String(","c, 29), New String(","c, 29)))
+        main.dgvData.CurrentCell = main.dgvData(29, 0)
         Ui.Answer(Sub(f)
                       Dim d As frmInData = CType(f, frmInData)
                       d.txtFileName.Text = input & ".missing"
@@ -29,6 +30,7 @@ Public Class InputTests
         Assert.Equal("F002 (z)", main.dgvData.Columns(1).HeaderText)
         Assert.Equal({"x" & vbTab & "y", "1" & vbTab & "2", "4" & vbTab & "5", "7" & vbTab & "8"}, main.dgvData.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
         Assert.Equal("表示は、入力データの先頭100件のみです。", main.tslStatus.Text)
+        main.dgvData.DrawToBitmap(New Drawing.Bitmap(main.dgvData.Width, main.dgvData.Height), main.dgvData.ClientRectangle)
         Ui.Quit(main)
     End Sub
 
